@@ -12,7 +12,7 @@ Public Enum Funcoes As Integer
     ValidaItemPorEstabelecimento
     ValidaInstrucaoProducao
     ConsultaEstruturaEtapas
-    ConsultaEstruturaCampos
+    ConsultaEstruturaCamposPersonalizadosContratos
     ConsultaEstruturaConstantes
     ValidaPermissaoOrdemProducaoPular
     ValidaItemProducao

@@ -1688,7 +1688,7 @@ Namespace Rotinas
                     Else
 
                         If Me.NumeroRotina = 708 AndAlso Usuario.EtapaFixa.Count > 0 Then
-                            If Config.CampoLógico("EtapasAvulsas" & Usuario.Canal) Then
+                            If Utilitarios.Config.CampoLógico("EtapasAvulsas" & Usuario.Canal) Then
                                 ' The server picks an avulsa stage among the user's fixed stages.
                                 ' -1 means an invalid query, -2 a stage already used, a positive
                                 ' value the stage to use, and 0 none.
