@@ -64,12 +64,11 @@ Public Module Utils
     ''' and names it nome. Empty text gives an empty table.
     ''' </summary>
     Public Function ConverteStringDataTable(ByVal nome As String, ByVal texto As String) As DataTable
-        Dim tabela As New DataTable(nome)
-        If Not String.IsNullOrEmpty(texto) Then
-            tabela.ReadXml(New StringReader(texto))
-            tabela.TableName = nome
-        End If
-        Return tabela
+        Dim dados As New DataSet
+        If Not String.IsNullOrEmpty(texto) Then dados.ReadXml(New StringReader(texto))
+        If dados.Tables.Count = 0 Then Return New DataTable(nome)
+        dados.Tables(0).TableName = nome
+        Return dados.Tables(0)
     End Function
 
 End Module
