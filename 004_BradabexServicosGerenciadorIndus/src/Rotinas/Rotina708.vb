@@ -1648,7 +1648,7 @@ Namespace Rotinas
             ' Set before OrdemProducaoSalvo so that the simple-execution or auto-logoff case can
             ' replace it with Fim.
             Me.Fluxo = Fluxograma.OP
-            Me.OrdemProducaoSalvo(Utils.CBool(Me.Etapa("f0392utilizalogoffautomatico"), False))
+            Me.OrdemProducaoSalvo(Me.Etapa IsNot Nothing AndAlso Utils.CBool(Me.Etapa("f0392utilizalogoffautomatico"), False))
 
             Return False
         End Function
