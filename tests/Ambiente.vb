@@ -34,14 +34,14 @@ Public Module Ambiente
             secao.AppendChild(item)
         Next
         doc.Save(arquivo)
-        ' On Mono, System.Web (behind the SOAP client) swaps the settings for the web ones, which in
-        ' a test domain come from machine.config, and RefreshSection reads nothing again: put the
-        ' client settings back and drop what they read.
+        ' On Mono, System.Web (HttpRuntime, behind the SOAP client) swaps the settings for the web
+        ' ones, which in a test domain come from machine.config, and RefreshSection reads nothing
+        ' again: have the swap done now, put the client settings back and drop what they read.
         Dim sistema = GetType(ConfigurationManager).GetField("configSystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         If sistema Is Nothing Then ConfigurationManager.RefreshSection("appSettings") : Return
         If _configuracao Is Nothing Then
             _configuracao = sistema.GetValue(Nothing)
-            Dim semUso As Integer = System.Web.Configuration.WebConfigurationManager.AppSettings.Count
+            Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(System.Web.HttpRuntime).TypeHandle)
         End If
         sistema.SetValue(Nothing, _configuracao)
         _configuracao.GetType().GetField("cfg", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(_configuracao, Nothing)
@@ -93,6 +93,10 @@ Public Class Terminal
     End Property
 
     Public Sub Digita(ParamArray teclas() As String)
+        Dim limite As Date = Now.AddSeconds(10)
+        While _conexao Is Nothing AndAlso Now < limite
+            Thread.Sleep(20)
+        End While
         For Each tecla As String In teclas
             Dim dados() As Byte = Text.Encoding.UTF8.GetBytes(tecla & vbCrLf)
             _conexao.GetStream().Write(dados, 0, dados.Length)
@@ -151,12 +155,16 @@ Public Class Sessao
 
         Servico = New Stubs.Rotina707Ws.Rotina707Ws(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Dados.xml"))
         _host = Stubs.Rotina707Ws.Rotina707Ws.Servidor(Servico, Url & "/rotinas/rotina707.asmx")
-        _host.Open()
-        System.Console.SetOut(TextWriter.Synchronized(_saida))
-
-        Controlador = New Controlador(New Colleter)
-        AddHandler Controlador.Mensagem, AddressOf Mensagens.Add
-        Controlador.Iniciar()
+        Try
+            _host.Open()
+            System.Console.SetOut(TextWriter.Synchronized(_saida))
+            Controlador = New Controlador(New Colleter)
+            AddHandler Controlador.Mensagem, AddressOf Mensagens.Add
+            Controlador.Iniciar()
+        Catch
+            Dispose()
+            Throw
+        End Try
     End Sub
 
     Public Sub New(ParamArray ajustes() As String)
@@ -195,10 +203,12 @@ Public Class Sessao
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Controlador.Parar()
-        Controlador.Dispose()
-        Controlador.Driver.Dispose()
-        _host.Close()
+        If Controlador IsNot Nothing Then
+            Controlador.Parar()
+            Controlador.Dispose()
+            Controlador.Driver.Dispose()
+        End If
+        _host.Abort()
         System.Console.SetOut(_console)
         For Each oTerminal In Terminais
             oTerminal.Dispose()
