@@ -75,6 +75,39 @@ Public Class Rotina708Tests
     End Sub
 
     <Fact>
+    Public Sub EtapaFixaEFlexivelAjudaDaRotinaEConfirmacaoDeDesenhoETamanho()
+        Using oSessao As New Sessao(2, {"Etapa0=2", "Etapa1=3;4"})
+            oSessao.Entra(oSessao.Terminal)
+            With oSessao.Terminal
+                .Digita("708")
+                .Espera("MONTAGEM")
+                .Espera("OP P/CONFIRMACAO")
+                .Digita("A", "101")
+                .Espera("ETAPA 2")
+                .Digita("C")
+                .Espera("OP P/CONFIRMACAO")
+            End With
+            oSessao.Entra(oSessao.Terminais(1), 2)
+            With oSessao.Terminais(1)
+                .Digita("708")
+                .Espera("OP P/CONFIRMACAO")
+                .Digita("52")
+                .Espera("ETAPA INCORRETA")
+                .Digita("54")
+                .Espera("Confirme Desenh")
+                .Digita("11")
+                .Espera("DESENHO INVALIDO")
+                .Digita("10")
+                .Espera("Confirme Tamanh")
+                .Digita("20", "1")
+                .Espera("* SALVO *")
+            End With
+            Assert.Contains("<op num=""54"" etapa=""3""", oSessao.Saida)
+            Assert.Equal(4, oSessao.Op(54)("etapa"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CamposPersonalizadosConstantesESalvarDesligado()
         Using oSessao = Entra("Consts0=1", "Const0-1=0;4;9;A;7")
             With oSessao.Terminal
