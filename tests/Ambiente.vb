@@ -59,6 +59,11 @@ Public Class Terminal
 
     Public ReadOnly Property Endereco As String
 
+    ''' <summary>
+    ''' Set when the program closed the connection.
+    ''' </summary>
+    Public ReadOnly Property Fechado As New ManualResetEvent(False)
+
     Public Sub New()
         _ouvinte.Start()
         Endereco = "127.0.0.1:" & CType(_ouvinte.LocalEndpoint, Net.IPEndPoint).Port
@@ -79,6 +84,7 @@ Public Class Terminal
             End While
         Catch ex As Exception
         End Try
+        Fechado.Set()
     End Sub
 
     ''' <summary>
