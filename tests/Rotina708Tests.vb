@@ -28,7 +28,9 @@ Public Class Rotina708Tests
                 .Espera("Qtd Linha")
                 .Digita("2", "L7", "1")
                 .Espera("Informe a Funcao")
-                .Digita("1", "1", "3", "")
+                .Digita("1", "1", ".")
+                .Espera(ChrW(27) & "[5i" & ChrW(5) & ChrW(27) & "[4i")
+                .Digita("0,5", "")
                 .Espera("Informe o Lote")
                 .Espera("Confirma Item?")
                 .Digita("1", "")
@@ -48,7 +50,7 @@ Public Class Rotina708Tests
                 .Espera("OP P/CONFIRMACAO")
             End With
             For Each parte In {"<op num=""53"" etapa=""2""", "<rec id=""1"" qtd=""10"" lote=""L1"" fat=""False"" />", "<rec id=""2"" qtd=""2"" lote=""L7""",
-                               "<item id=""1"" tipo=""ITEM"" item=""1"" qtd=""3"" lote=""L7"" fat=""False"" />", "<item id=""2"" tipo=""INSTRUC"" inst=""11"" />"}
+                               "<item id=""1"" tipo=""ITEM"" item=""1"" qtd=""0.5"" lote=""L7"" fat=""False"" />", "<item id=""2"" tipo=""INSTRUC"" inst=""11"" />"}
                 Assert.Contains(parte, oSessao.Saida)
             Next
             Assert.Equal(3, oSessao.Op(53)("etapa"))
@@ -109,8 +111,16 @@ Public Class Rotina708Tests
 
     <Fact>
     Public Sub CamposPersonalizadosConstantesESalvarDesligado()
-        Using oSessao = Entra("Consts0=1", "Const0-1=0;4;9;A;7")
+        Using oSessao As New Sessao("Consts0=1", "Const0-1=0;4;9;A;7")
+            ' A field of stage 0 is asked on every stage, after the stage's own fields.
+            Dim oCampo As DataRow = oSessao.Servico.Dados.Tables("t0689").NewRow
+            For Each coluna In {"f0689rotina=708", "f0689idcampo=6", "f0689titulointegracao=Turno", "f0689tipo=2", "f0691obrigatorio=1", "f0392idetapaproducao=0"}
+                oCampo(coluna.Split("="c)(0)) = coluna.Split("="c)(1)
+            Next
+            oSessao.Servico.Dados.Tables("t0689").Rows.Add(oCampo)
+            oSessao.Entra(oSessao.Terminal)
             With oSessao.Terminal
+                .Digita("708")
                 .Digita("4", "55")
                 .Espera("Observacao")
                 .Digita("")
@@ -128,11 +138,13 @@ Public Class Rotina708Tests
                 .Digita("9")
                 .Espera("INVALIDO")
                 .Digita("2")
+                .Espera("Turno")
+                .Digita("3")
                 .Espera("Confirma OP?")
                 .Digita("Z.", "1")
                 .Espera("* SALVO *")
                 For Each parte In {"<cpo cod=""2"" val=""12,5"" const="""" />", "<cpo cod=""3"" val=""31/12/99"" const="""" />",
-                                   "<cpo cod=""4"" val=""1"" const="""" />", "<cpo cod=""5"" val="""" const=""102"" />", "<cpo cod=""9"" val="""" const=""7"" />"}
+                                   "<cpo cod=""4"" val=""1"" const="""" />", "<cpo cod=""5"" val="""" const=""102"" />", "<cpo cod=""6"" val=""3"" const="""" />", "<cpo cod=""9"" val="""" const=""7"" />"}
                     Assert.Contains(parte, oSessao.Saida)
                 Next
                 Assert.DoesNotContain("Operacao 708", oSessao.Saida)
@@ -141,7 +153,7 @@ Public Class Rotina708Tests
                 ' Peso Caixa keeps its last value; saving is on again.
                 .Digita("55", "", "")
                 .Espera("Validade DDMMAA")
-                .Digita("010100", "2", "1")
+                .Digita("010100", "2", "1", "3")
                 .Espera("Confirma OP?")
                 .Digita("Z.", "1")
                 .Espera("* SALVO *")

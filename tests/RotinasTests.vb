@@ -23,6 +23,8 @@ Public Class RotinasTests
                 .Espera("Informe Linha")
                 .Digita("1")
                 .Espera("INICIA OP?")
+                .Digita("")
+                .Espera("SIM=1, NAO=2")
                 .Digita("1")
                 .Espera("* SALVO *")
                 .Espera("OP P/INICIO")

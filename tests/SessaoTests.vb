@@ -35,17 +35,27 @@ Public Class SessaoTests
 
     <Fact>
     Public Sub Ajuda()
-        Using oSessao As New Sessao()
-            oSessao.Entra(oSessao.Terminal)
+        ' A user timer of 0 is raised to the 300 ms floor.
+        Using oSessao As New Sessao("TemporizadorUsuario=0")
             With oSessao.Terminal
+                ' Before login no stages are loaded: topic 8 shows only the order's stage number.
+                .Digita("")
+                .Espera("Bradabex")
+                .Digita("", "A", "8.53")
+                .Espera("OP ETAPA           2")
+                .Digita("C")
+                .Espera("Usuario")
+                .Digita("1", "1")
+                .Espera("Rotina")
                 .Digita("A")
                 .Espera("Topico de Ajuda")
                 .Digita("2")
                 .Espera("1-OPERADOR UM")
                 .Digita("9")
                 .Espera("QUALQUER")
-                .Digita("50")
-                .Espera("TOPICO INVALIDO")
+                ' A line longer than the display goes out without padding, cut at two rows.
+                .Digita("50.12345678901234567")
+                .Espera("TOPICO INVALIDO 50-123456789012")
                 .Digita("C")
                 .Espera("Rotina")
             End With

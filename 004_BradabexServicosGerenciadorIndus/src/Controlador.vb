@@ -3,7 +3,7 @@ Imports Bradabex.Servicos.GerenciadorIndustrial.Core.Drivers
 
 ''' <summary>
 ''' Owns the terminal sessions, the driver they all share and the hosted activation service.
-''' Disposing it disposes every session and closes the service.
+''' Disposing it stops the keyboard reading, disposes every session and closes the service.
 ''' </summary>
 Public Class Controlador
     Implements IDisposable
@@ -256,6 +256,7 @@ Public Class Controlador
 
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
+            Parar()
             For ix As Integer = 0 To Usuarios.Count - 1
                 Usuarios(ix).Dispose()
             Next

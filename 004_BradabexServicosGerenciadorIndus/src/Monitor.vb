@@ -31,7 +31,11 @@ Public Class Monitor
         Temporizador.Enabled = False
         Try
             While Itens.Count > 0
-                With Itens.Dequeue()
+                Dim oItem As ItensMonitor
+                SyncLock Itens
+                    oItem = Itens.Dequeue()
+                End SyncLock
+                With oItem
 
                     ' The Tipo codes are 1 to connect, 2 to disconnect, 3 to start a routine,
                     ' 4 to end it, 5 for the display and 6 for the keyboard. They must match
@@ -68,44 +72,58 @@ Public Class Monitor
 
         ' Items stay queued while the monitor is active.
         If Not Ativo Then
-            Itens.Clear()
+            SyncLock Itens
+                Itens.Clear()
+            End SyncLock
         End If
     End Sub
 
     Public Sub ConectarUsuario(ByVal Canal As Integer, ByVal Usuario As String)
         ' Events raised while inactive are dropped, not queued.
         If Ativo Then
-            Itens.Enqueue(New ItensMonitor(1, Canal, Usuario))
+            SyncLock Itens
+                Itens.Enqueue(New ItensMonitor(1, Canal, Usuario))
+            End SyncLock
         End If
     End Sub
 
     Public Sub DesconectaUsuario(ByVal Canal As Integer)
         If Ativo Then
-            Itens.Enqueue(New ItensMonitor(2, Canal))
+            SyncLock Itens
+                Itens.Enqueue(New ItensMonitor(2, Canal))
+            End SyncLock
         End If
     End Sub
 
     Public Sub AtivarRotina(ByVal Canal As Integer, ByVal Rotina As String)
         If Ativo Then
-            Itens.Enqueue(New ItensMonitor(3, Canal, Rotina))
+            SyncLock Itens
+                Itens.Enqueue(New ItensMonitor(3, Canal, Rotina))
+            End SyncLock
         End If
     End Sub
 
     Public Sub DesativarRotina(ByVal Canal As Integer)
         If Ativo Then
-            Itens.Enqueue(New ItensMonitor(4, Canal))
+            SyncLock Itens
+                Itens.Enqueue(New ItensMonitor(4, Canal))
+            End SyncLock
         End If
     End Sub
 
     Public Sub AtualizarVisor(ByVal Canal As Integer, ByVal Texto As String)
         If Ativo Then
-            Itens.Enqueue(New ItensMonitor(5, Canal, Texto))
+            SyncLock Itens
+                Itens.Enqueue(New ItensMonitor(5, Canal, Texto))
+            End SyncLock
         End If
     End Sub
 
     Public Sub AtualizarTeclado(ByVal Canal As Integer, ByVal Texto As String)
         If Ativo Then
-            Itens.Enqueue(New ItensMonitor(6, Canal, Texto))
+            SyncLock Itens
+                Itens.Enqueue(New ItensMonitor(6, Canal, Texto))
+            End SyncLock
         End If
     End Sub
 

@@ -237,9 +237,10 @@ Public MustInherit Class RotinaBase
         conteudo = conteudo.Replace(",", NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
         conteudo = conteudo.Replace(".", NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
 
-        ' OrElse keeps CDbl from running on empty text. Zero and negative values are rejected.
+        ' OrElse keeps CDbl from running on empty text. Zero, negative values and text that isn't a
+        ' number are rejected.
         ' Empty text passes only when opcional is True.
-        If String.Equals(conteudo, String.Empty) OrElse Not (CDbl(conteudo) > 0) Then
+        If String.Equals(conteudo, String.Empty) OrElse Not (Utils.CDbl(conteudo) > 0) Then
             If opcional AndAlso String.Equals(conteudo, String.Empty) Then
                 Return True
             Else
@@ -253,7 +254,7 @@ Public MustInherit Class RotinaBase
 
     Protected Function ValorBooleanoValido(ByVal conteudo As String) As Boolean
         ' Only 1 (yes) and 2 (no) are accepted, matching ConfirmacaoSimNao.
-        Select Case CInt(conteudo)
+        Select Case Utils.CInt(conteudo)
             Case 1, 2
                 Return True
             Case Else

@@ -445,13 +445,15 @@ Public Class Usuario
                     Dim nEtapa As Integer = Utils.CInt(ExecutaFuncao(Funcoes.ConsultaEtapaOrdemProducao, Params(0)))
                     ' A step with an integration title shows that title, and -1 then suppresses
                     ' the other messages. Zero means no step, so the order status is checked
-                    ' instead.
-                    For Each Linha As DataRow In (From Etapa In Me.Etapas Where Convert.ToInt32(Etapa("f0392idetapaproducao")) = nEtapa Select Etapa)
-                        If Not Linha("f0392titulointegracao") Is DBNull.Value Then
-                            Alerta("OP ETAPA " & nEtapa.ToString & vbCr & Linha("f0392titulointegracao").ToString)
-                            nEtapa = -1
-                        End If
-                    Next
+                    ' instead. Before login no steps are loaded and only the number is shown.
+                    If Me.Etapas IsNot Nothing Then
+                        For Each Linha As DataRow In (From Etapa In Me.Etapas Where Convert.ToInt32(Etapa("f0392idetapaproducao")) = nEtapa Select Etapa)
+                            If Not Linha("f0392titulointegracao") Is DBNull.Value Then
+                                Alerta("OP ETAPA " & nEtapa.ToString & vbCr & Linha("f0392titulointegracao").ToString)
+                                nEtapa = -1
+                            End If
+                        Next
+                    End If
                     If nEtapa = 0 Then
                         ConsultaStatusOrdemProducao(Utils.CInt(Params(0)))
                     ElseIf nEtapa > 0 Then

@@ -88,14 +88,16 @@ Public MustInherit Class UsuarioBase
 #End Region
 
     Public Sub AdicionaComando(ByVal Comando As String)
-        Comandos.Enqueue(Comando)
+        SyncLock Comandos
+            Comandos.Enqueue(Comando)
+        End SyncLock
     End Sub
 
 #Region " Temporizador para processar os comandos "
 
     ''' <summary>
     ''' The timer is off while the queue drains so ticks never overlap. Finally turns it back on
-    ''' even if draining fails.
+    ''' even if draining fails, unless the user was disposed meanwhile.
     ''' </summary>
     Private Sub timers_Elapsed(ByVal sender As Object, ByVal e As EventArgs)
 
@@ -111,7 +113,9 @@ Public MustInherit Class UsuarioBase
                 Try
 
                     Dim commandoValido As String
-                    commandoValido = Comandos.Dequeue()
+                    SyncLock Comandos
+                        commandoValido = Comandos.Dequeue()
+                    End SyncLock
                     ' Teclado shows the last command taken, even if Executa then fails.
                     _teclado = commandoValido
                     ' Monitor must be set before the first command arrives. Controlador sets it
@@ -128,8 +132,8 @@ Public MustInherit Class UsuarioBase
             End While
 
         Finally
-            'habilita o temporizador
-            Temporizador.Enabled = True
+            'habilita o temporizador, a menos que o usuário já tenha sido descartado
+            Temporizador.Enabled = Not Me.disposedValue
 
         End Try
 
@@ -210,10 +214,9 @@ Public MustInherit Class UsuarioBase
         If Texto.IndexOf(vbCr) > -1 Then
             Dim tx() As String = Texto.Split(Chr(13))
             For ix As Integer = 0 To tx.Length - 1
-                'borda apenas nas linhas em branco e na segunda linha de CONFIRMA_DADO,
-                'para fazer os pontos alinharem todas nesta linha (principalmente no Ingenico)
-                'e não considerar multiplicar o tempo por duas linhas para o Hyperlink
-                If ix < tx.Length AndAlso tx.Length > 1 OrElse tx(ix).Length < Me.Driver.Colunas - 1 Then
+                'borda em cada linha que cabe no visor, para que cada uma ocupe uma linha
+                'inteira; uma linha mais longa que o visor segue sem borda
+                If tx(ix).Length < Me.Driver.Colunas Then
                     ' With 20 columns, "OK" gets 9 spaces on each side (20 chars), while "ABC"
                     ' gets 8 on each side plus one trailing space (20).
                     nColuns = (Me.Driver.Colunas - tx(ix).Length) \ 2
@@ -318,11 +321,13 @@ Public MustInherit Class UsuarioBase
         Temporizador = New Timers.Timer
 
         '2 - seta o intervalo dele baseado na configuracao padrao TemporizadorUsuario 
-        Temporizador.Interval = Utils.CInt(Utils.Config("TemporizadorUsuario"))
-        ' The interval between queue checks has the same 300 ms floor.
-        If Temporizador.Interval < 300 Then
-            Temporizador.Interval = 300
+        Dim nIntervalo As Integer = Utils.CInt(Utils.Config("TemporizadorUsuario"))
+        ' The interval between queue checks has the same 300 ms floor, applied before the timer
+        ' takes it, since the timer refuses zero or less.
+        If nIntervalo < 300 Then
+            nIntervalo = 300
         End If
+        Temporizador.Interval = nIntervalo
 
         '3 - adiciona o processamento ao evento tick do temporizador
         AddHandler Temporizador.Elapsed, AddressOf Me.timers_Elapsed
@@ -335,7 +340,7 @@ Public MustInherit Class UsuarioBase
     Private disposedValue As Boolean
 
     ''' <summary>
-    ''' Stops the timer and detaches the handler; commands still queued are not processed.
+    ''' Stops the timer, detaches the handler and disposes the timer; commands still queued are not processed.
     ''' </summary>
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
@@ -344,6 +349,7 @@ Public MustInherit Class UsuarioBase
                     Temporizador.Enabled = False
                 End If
                 RemoveHandler Temporizador.Elapsed, AddressOf Me.timers_Elapsed
+                Temporizador.Dispose()
             End If
         End If
         Me.disposedValue = True

@@ -1254,9 +1254,9 @@ Namespace Rotinas
                     Me.Item = intComando
                     Me.ItemPermiteInformarLote = Me.ItemPermitInformarLote(Me.Item)
                 Case Fluxograma.F1_Quantidade
-                    If intComando = 0 Then
+                    If SolicitacaoLeituraEquipamentos(comando) Then
                         Return False
-                    ElseIf SolicitacaoLeituraEquipamentos(comando) Then
+                    ElseIf Utils.CDbl(comando) = 0 Then
                         Return False
                     ElseIf Not ValorDecimalValido(comando, False) Then
                         Return False
@@ -1498,6 +1498,8 @@ Namespace Rotinas
                     ElseIf Me.UtilizaNovaLinhaEtapa Then
                         If Me.UtilizaApenasNovaEtapa Then
                             Me.Fluxo = Fluxograma.F9_NovaEtapa
+                        Else
+                            Me.Fluxo = Fluxograma.F9_NovaLinha
                         End If
                     ElseIf Me.UtilizaRecusa Then
                         Me.Fluxo = Fluxograma.F9_Recusa
@@ -1795,7 +1797,7 @@ Namespace Rotinas
                 Me.Subtracao = False
 
                 If Me.Etapa IsNot Nothing Then
-                    Me.CamposPersonalizadosPorEtapa.RowFilter = "f0392idetapaproducao = 0" & Me.Etapa("f0392idetapaproducao").ToString
+                    Me.CamposPersonalizadosPorEtapa.RowFilter = "f0392idetapaproducao = 0 OR f0392idetapaproducao = " & Me.Etapa("f0392idetapaproducao").ToString
 
                     ' "Subtracao-<stage>" names the earlier stage whose weight is subtracted from
                     ' entered quantities. 0 turns subtraction off, and it stays off when there is

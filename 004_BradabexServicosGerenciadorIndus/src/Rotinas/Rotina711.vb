@@ -25,9 +25,7 @@ Namespace Rotinas
             UtilizaNovaLinhaEtapa = True
             UtilizaApenasNovaEtapa = True
 
-            MyBase.Inicializa()
-
-            Return True
+            Return MyBase.Inicializa()
         End Function
 
         ''' <summary>
