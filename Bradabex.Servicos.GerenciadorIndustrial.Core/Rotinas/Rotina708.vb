@@ -378,7 +378,7 @@ Namespace Rotinas
             If String.Equals(comando, ".") OrElse String.Equals(comando, ",") Then
                 ' "." or "," asks the equipment for a reading by sending ENQ. The keystroke is
                 ' never used as a value, so callers return False and stay on the same step.
-                Me.Usuario.Imprime(ControlChars.Enq)
+                Me.Usuario.Imprime(ChrW(5))
                 Return True
             End If
             Return False
