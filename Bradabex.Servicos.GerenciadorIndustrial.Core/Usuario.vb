@@ -576,9 +576,9 @@ Public Class Usuario
             If FuncaoValida Then
                 FuncaoValida = ExecutaFuncaoTeclado(Funcao)
                 ' ExecutaFuncaoTeclado returns True only for F3 outside Rotina and Ajuda, so F3
-                ' steps back one prompt, for example Senha to Usuario. The Fluxo > 1 check keeps
-                ' the flow from going below Inicio.
-                If FuncaoValida AndAlso Fluxo > 1 Then Fluxo -= 1
+                ' steps back one prompt, for example Senha to Usuario. The Fluxo > Inicio check
+                ' keeps the flow from going below Inicio.
+                If FuncaoValida AndAlso Fluxo > Fluxograma.Inicio Then Fluxo -= 1
 
             Else
                 If ExecutaComandoTeclado(Comando) Then

@@ -212,7 +212,7 @@ Public MustInherit Class UsuarioBase
 
         'Verifica se existe quebra de linha
         If Texto.IndexOf(vbCr) > -1 Then
-            Dim tx() As String = Texto.Split(Chr(13))
+            Dim tx() As String = Texto.Split(ControlChars.Cr)
             For ix As Integer = 0 To tx.Length - 1
                 'borda em cada linha que cabe no visor, para que cada uma ocupe uma linha
                 'inteira; uma linha mais longa que o visor segue sem borda

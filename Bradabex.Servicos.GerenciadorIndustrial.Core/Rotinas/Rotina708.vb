@@ -135,7 +135,7 @@ Namespace Rotinas
 
         Public Overrides ReadOnly Property Inicio As Integer
             Get
-                Return 1
+                Return Fluxograma.Inicio
             End Get
         End Property
 
@@ -147,7 +147,7 @@ Namespace Rotinas
 
         Public Overrides ReadOnly Property Fim As Integer
             Get
-                Return 26
+                Return Fluxograma.Fim
             End Get
         End Property
 
@@ -937,9 +937,9 @@ Namespace Rotinas
                 With Me.Valores.Rows(i)
                     Me.Nivel("cpo")
                     Me.Atributo("cod", .Item("campo").ToString)
-                    ' Fields of type 5 send their value as "const" with an empty "val"; every
+                    ' Alternative fields send their value as "const" with an empty "val"; every
                     ' other type does the reverse.
-                    If Utils.CInt(.Item("tipo")) = 5 Then
+                    If Utils.CInt(.Item("tipo")) = Consts.TiposCamposPersonalizados.Alternativas Then
                         Me.Atributo("val", String.Empty)
                         Me.Atributo("const", .Item("valor").ToString)
                     Else
@@ -1994,7 +1994,7 @@ Namespace Rotinas
                         Return False
                     End If
 
-                    If CInt(Me.Fluxo) > 2 Then
+                    If Me.Fluxo > Fluxograma.Etapa Then
                         If Me.Etapa("f0392titulointegracao") Is DBNull.Value Then
                             Me.Usuario.Alerta("ETAPA " & vbCr & Me.Etapa("f0392idetapaproducao").ToString)
                         Else

@@ -72,14 +72,14 @@ Namespace Rotinas
                     ' The server must answer exactly -2 for the stage to be accepted. Every other
                     ' reply rejects it.
                     If Utils.CInt(Usuario.ExecutaFuncao(Funcoes.ValidaEtapaAvulsaOrdemProducao, ordem.ToString & ";" & params(0))) <> -2 Then
-                        Usuario.Alerta("ETAPA INVALIDA" & Chr(13) & "OU NAO UTILIZAD")
+                        Usuario.Alerta("ETAPA INVALIDA" & vbCr & "OU NAO UTILIZAD")
                         OrdemProducaoExiste = False : Exit Function
                     End If
                     UtilizaEstornoFixo = True
                     EtapaEstorno = Utils.CInt(params(0))
                 Else
                     ' Zero or negative values stop here, with the entered text shown in the alert.
-                    Usuario.Alerta("ETAPA " & params(0) & Chr(13) & "INVALIDA")
+                    Usuario.Alerta("ETAPA " & params(0) & vbCr & "INVALIDA")
                     OrdemProducaoExiste = False : Exit Function
                 End If
             End If

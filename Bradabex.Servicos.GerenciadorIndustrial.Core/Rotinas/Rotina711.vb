@@ -43,7 +43,7 @@ Namespace Rotinas
                     ValidaPermissaoOrdemProducaoReprocessar = False
 
                 Case -1
-                    Usuario.Alerta("OP NAO PODE" & Chr(13) & "REPROCESSAR")
+                    Usuario.Alerta("OP NAO PODE" & vbCr & "REPROCESSAR")
                     ValidaPermissaoOrdemProducaoReprocessar = False
 
                 Case 1

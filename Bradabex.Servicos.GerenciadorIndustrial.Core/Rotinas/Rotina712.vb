@@ -41,7 +41,7 @@ Namespace Rotinas
                     ValidaPermissaoOrdemProducaoRecusar = False
 
                 Case -1
-                    Usuario.Alerta("OP NAO PODE" & Chr(13) & "RECUSAR")
+                    Usuario.Alerta("OP NAO PODE" & vbCr & "RECUSAR")
                     ValidaPermissaoOrdemProducaoRecusar = False
 
                 Case 1

@@ -78,7 +78,7 @@ Namespace Rotinas
                 TamanhoNome = Usuario.ExecutaFuncao(Funcoes.ConsultaNomeCampoPersonalizado, Utils.Config("TrocaCampo"))
                 ' An empty label would leave the size prompt blank, so startup fails instead.
                 If String.Equals(TamanhoNome, String.Empty) Then
-                    Usuario.Alerta("CONF TROCA AUTO" & Chr(13) & "INVALIDA")
+                    Usuario.Alerta("CONF TROCA AUTO" & vbCr & "INVALIDA")
                     Inicializa = False : Exit Function
                 End If
             End If
@@ -100,7 +100,7 @@ Namespace Rotinas
             '
 
             If Utils.CInt(Usuario.ExecutaFuncao(Funcoes.ValidaPermissaoOrdemProducaoTrocar, Ordem.ToString)) <> 1 Then
-                Usuario.Alerta("OP NAO LIBERADA" & Chr(13) & "PARA TROCA")
+                Usuario.Alerta("OP NAO LIBERADA" & vbCr & "PARA TROCA")
                 OrdemProducaoExiste = False : Exit Function
             End If
 
@@ -113,7 +113,7 @@ Namespace Rotinas
             '
 
             If Utils.CInt(Usuario.ExecutaFuncao(Funcoes.ValidaItemVenda, Item.ToString)) <> 1 Then
-                Usuario.Alerta("ITEM DE VENDA" & Chr(13) & "NAO ENCONTRADO")
+                Usuario.Alerta("ITEM DE VENDA" & vbCr & "NAO ENCONTRADO")
                 ItemVendaExiste = False : Exit Function
             End If
 
@@ -190,7 +190,7 @@ Namespace Rotinas
                 Case Fluxograma.Tamanho
                     Usuario.Escreve(TamanhoNome)
                 Case Fluxograma.Confirma
-                    Usuario.Escreve(MensagemConfirmacao & Chr(13) & ConfirmacaoSimNao)
+                    Usuario.Escreve(MensagemConfirmacao & vbCr & ConfirmacaoSimNao)
             End Select
         End Sub
 
