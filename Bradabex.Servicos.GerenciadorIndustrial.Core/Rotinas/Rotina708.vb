@@ -141,7 +141,7 @@ Namespace Rotinas
 
         Public Overrides ReadOnly Property Atual As Integer
             Get
-                Return CInt(Me.Fluxo)
+                Return Me.Fluxo
             End Get
         End Property
 
@@ -272,7 +272,7 @@ Namespace Rotinas
                 Dim i As Integer
 
                 ' Only entries whose value is positive are kept: "3;0;7" gives 3 and 7.
-                arrEtapas = Utils.Config("AutoclaveEtapas").Split(CChar(";"))
+                arrEtapas = Utils.Config("AutoclaveEtapas").Split(";"c)
                 Me.AutoclaveEtapas = New List(Of Integer)
                 For i = 0 To arrEtapas.Length - 1
                     If Utils.CInt(arrEtapas(i)) > 0 Then Me.AutoclaveEtapas.Add(Utils.CInt(arrEtapas(i)))
@@ -322,7 +322,7 @@ Namespace Rotinas
             stringEtapasComSeparadorPontoEVirgula = Utils.Config("TrocaEtapa")
             If Not IsNothing(stringEtapasComSeparadorPontoEVirgula) Then
                 Dim etapasSeparadasPorPontoEVirgula() As String
-                etapasSeparadasPorPontoEVirgula = stringEtapasComSeparadorPontoEVirgula.Split(CChar(";"))
+                etapasSeparadasPorPontoEVirgula = stringEtapasComSeparadorPontoEVirgula.Split(";"c)
                 ' An absent TrocaEtapa gives an empty list.
                 colecaoEtapas.AddRange(etapasSeparadasPorPontoEVirgula.Select(Function(e) Utils.CInt(e)))
             End If
@@ -820,7 +820,7 @@ Namespace Rotinas
             Return Utils.CInt(Me.Usuario.ExecutaFuncao(Funcoes.RetornaQuantidadeDeItensQueCorrespondemAoTamanhoDigitado, Me.OrdemProducao.ToString & ";" & tamanho.ToString))
         End Function
         Private Function RetornaSubTamanhoDosItensQueCorrespondemAoTamanhoDigitado(tamanho As Integer) As List(Of String)
-            Dim subTamanhos As String() = Me.Usuario.ExecutaFuncao(Funcoes.RetornaSubTamanhosDosItensQueCorrespondemAoTamanhoDigitado, Me.OrdemProducao.ToString & ";" & tamanho.ToString).Split(CChar("|"))
+            Dim subTamanhos As String() = Me.Usuario.ExecutaFuncao(Funcoes.RetornaSubTamanhosDosItensQueCorrespondemAoTamanhoDigitado, Me.OrdemProducao.ToString & ";" & tamanho.ToString).Split("|"c)
             Return subTamanhos.ToList
         End Function
         ''' <summary>
@@ -1004,7 +1004,7 @@ Namespace Rotinas
         Public Overrides Sub MudaFluxo(ByVal incremento As Integer)
             ' There is no range check: Fluxo becomes whatever Fluxograma value has the new number.
             ' It stays between Inicio (1) and Fim (26) only if callers keep it there.
-            Me.Fluxo = CType(CInt(Me.Fluxo) + incremento, Fluxograma)
+            Me.Fluxo = CType(Me.Fluxo + incremento, Fluxograma)
         End Sub
 
         Public Overrides Sub AtualizaTela()

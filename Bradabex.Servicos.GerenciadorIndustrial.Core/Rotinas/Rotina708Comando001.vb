@@ -182,7 +182,7 @@ Namespace Rotinas
 
         Public Overrides Sub MudaFluxo(ByVal incremento As Integer)
             ' Moves by raw enum value, so +1 from Maquina lands on Confirma.
-            Fluxo = CType(CInt(Fluxo) + incremento, Fluxograma)
+            Fluxo = CType(Fluxo + incremento, Fluxograma)
         End Sub
 
         Public Overrides Sub AtualizaTela()

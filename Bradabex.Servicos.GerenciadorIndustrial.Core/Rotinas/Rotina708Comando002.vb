@@ -136,7 +136,7 @@ Namespace Rotinas
         End Function
 
         Public Overrides Sub MudaFluxo(ByVal incremento As Integer)
-            Fluxo = CType(CInt(Fluxo) + incremento, Fluxograma)
+            Fluxo = CType(Fluxo + incremento, Fluxograma)
         End Sub
 
         Public Overrides Sub AtualizaTela()
