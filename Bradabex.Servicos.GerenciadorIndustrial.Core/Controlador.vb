@@ -164,7 +164,7 @@ Public Class Controlador
 
     End Function
 
-    Public Function RetonaNomeUsuarioLogado(ByVal canal As Integer) As String
+    Public Function RetornaNomeUsuarioLogado(ByVal canal As Integer) As String
         ' Channels are unique in Usuarios, so SingleOrDefault finds at most one session.
         Return (From usuario In Usuarios Where usuario.Canal = canal Select usuario).SingleOrDefault().NomeUsuario
     End Function
@@ -245,7 +245,7 @@ Public Class Controlador
         oAtivador.Driver = _driver
 
         ' Lets the driver ask for the name logged in on a channel.
-        _driver.RetornaNomeUsuarioLogado = AddressOf RetonaNomeUsuarioLogado
+        _driver.RetornaNomeUsuarioLogado = AddressOf RetornaNomeUsuarioLogado
 
         _servico = Tools.ServidorAtivador(oAtivador)
         _servico.Open()

@@ -25,7 +25,7 @@ Public Class Monitor
 
     Public Property Servico() As IMonitor
 
-    Private Sub timers_Elapsed(ByVal sender As Object, _
+    Private Sub Temporizador_Elapsed(ByVal sender As Object, _
                                ByVal e As System.EventArgs)
         ' The timer stays off while draining, so no new tick starts until this one finishes.
         Temporizador.Enabled = False
@@ -132,7 +132,7 @@ Public Class Monitor
     Public Sub New()
         Temporizador = New Timers.Timer
         Temporizador.Interval = 500
-        AddHandler Temporizador.Elapsed, AddressOf timers_Elapsed
+        AddHandler Temporizador.Elapsed, AddressOf Temporizador_Elapsed
         Temporizador.Enabled = False
         Itens = New Queue(Of ItensMonitor)
     End Sub

@@ -14,7 +14,7 @@ Public MustInherit Class UsuarioBase
     Private _visor As String = String.Empty
     Private _teclado As String = String.Empty
     ''' <summary>
-    ''' Filled by AdicionaComando and drained in arrival order by timers_Elapsed.
+    ''' Filled by AdicionaComando and drained in arrival order by Temporizador_Elapsed.
     ''' </summary>
     Private _Comandos As Queue(Of String)
     Private _Temporizador As Timers.Timer
@@ -99,7 +99,7 @@ Public MustInherit Class UsuarioBase
     ''' The timer is off while the queue drains so ticks never overlap. Finally turns it back on
     ''' even if draining fails, unless the user was disposed meanwhile.
     ''' </summary>
-    Private Sub timers_Elapsed(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Temporizador_Elapsed(ByVal sender As Object, ByVal e As EventArgs)
 
         'desabilita o temporizador
         Temporizador.Enabled = False
@@ -112,16 +112,16 @@ Public MustInherit Class UsuarioBase
                 ' rest of the queue still runs.
                 Try
 
-                    Dim commandoValido As String
+                    Dim comandoValido As String
                     SyncLock Comandos
-                        commandoValido = Comandos.Dequeue()
+                        comandoValido = Comandos.Dequeue()
                     End SyncLock
                     ' Teclado shows the last command taken, even if Executa then fails.
-                    _teclado = commandoValido
+                    _teclado = comandoValido
                     ' Monitor must be set before the first command arrives. Controlador sets it
                     ' right after construction and starts keyboard reading only later, in Iniciar.
-                    Me.Monitor.AtualizarTeclado(Canal, commandoValido)
-                    Me.Executa(commandoValido)
+                    Me.Monitor.AtualizarTeclado(Canal, comandoValido)
+                    Me.Executa(comandoValido)
 
                 Catch exec As Exception
 
@@ -272,7 +272,7 @@ Public MustInherit Class UsuarioBase
     End Sub
 
     ''' <summary>
-    ''' A driver failure becomes a typed exception, which timers_Elapsed logs when it comes from
+    ''' A driver failure becomes a typed exception, which Temporizador_Elapsed logs when it comes from
     ''' Executa.
     ''' </summary>
     Public Sub LimpaTela()
@@ -330,7 +330,7 @@ Public MustInherit Class UsuarioBase
         Temporizador.Interval = nIntervalo
 
         '3 - adiciona o processamento ao evento tick do temporizador
-        AddHandler Temporizador.Elapsed, AddressOf Me.timers_Elapsed
+        AddHandler Temporizador.Elapsed, AddressOf Me.Temporizador_Elapsed
 
         '4 - habilita o temporizador 
         Temporizador.Enabled = True
@@ -348,7 +348,7 @@ Public MustInherit Class UsuarioBase
                 If Temporizador.Enabled Then
                     Temporizador.Enabled = False
                 End If
-                RemoveHandler Temporizador.Elapsed, AddressOf Me.timers_Elapsed
+                RemoveHandler Temporizador.Elapsed, AddressOf Me.Temporizador_Elapsed
                 Temporizador.Dispose()
             End If
         End If
