@@ -20,7 +20,7 @@ Public Class Coletor
 
 
     Public Sub EscreveTexto(ByVal value As String)
-        Dim Text As New System.Text.StringBuilder()
+        Dim Visor As New System.Text.StringBuilder()
 
         ' All line breaks become CR, so a single Split on CR handles CRLF, LF and CR input
         ' alike.
@@ -35,16 +35,16 @@ Public Class Coletor
             ' Lines wrap at 16 characters, the same as Coletores.Colunas. A 40-character line
             ' shows as 16, 16 and 8. Empty pieces are dropped, so blank lines do not appear.
             While txt.Length > 16
-                Text.AppendLine(txt.Substring(0, 16))
+                Visor.AppendLine(txt.Substring(0, 16))
                 txt = txt.Substring(16)
             End While
 
             If Not String.IsNullOrEmpty(txt) Then
-                Text.AppendLine(txt)
+                Visor.AppendLine(txt)
             End If
         Next
 
-        lblTexto.Text = Text.ToString
+        lblTexto.Text = Visor.ToString
 
         ' DoEvents repaints the label before the Sleep. Each write blocks the calling thread
         ' for 100 ms.
