@@ -3,8 +3,6 @@ using System;
 
 
 
-using System.Runtime.Remoting.Messaging;
-
 using System.ServiceModel;
 
 using System.ServiceModel.Channels;
@@ -18,10 +16,6 @@ namespace Bradabex.Servicos.GerenciadorIndustrial.Common
 
         public Tools()
         {
-
-            {
-            }
-
         }
 
         private static string Ip()
@@ -80,13 +74,9 @@ namespace Bradabex.Servicos.GerenciadorIndustrial.Common
         public static IAtivador ClienteAtivador()
         {
 
-            ChannelFactory<IAtivador> scf;
-
             // Each call builds a new factory and channel; the caller owns the returned proxy and
             // must close it.
-            scf = new ChannelFactory<IAtivador>(Bind(), new EndpointAddress(Ativador()));
-
-            return scf.CreateChannel();
+            return new ChannelFactory<IAtivador>(Bind(), new EndpointAddress(Ativador())).CreateChannel();
 
         }
 
@@ -119,11 +109,7 @@ namespace Bradabex.Servicos.GerenciadorIndustrial.Common
         public static IMonitor ClienteMonitor()
         {
 
-            ChannelFactory<IMonitor> scf;
-
-            scf = new ChannelFactory<IMonitor>(Bind(), new EndpointAddress(Monitor()));
-
-            return scf.CreateChannel();
+            return new ChannelFactory<IMonitor>(Bind(), new EndpointAddress(Monitor())).CreateChannel();
 
         }
 
