@@ -150,8 +150,8 @@ Public Class Rotina708Tests
                 Assert.DoesNotContain("Operacao 708", oSessao.Saida)
                 Assert.Equal(4, oSessao.Op(55)("etapa"))
 
-                ' Peso Caixa keeps its last value; saving is on again.
-                .Digita("55", "", "")
+                ' Observacao takes text; Peso Caixa keeps its last value; saving is on again.
+                .Digita("55", "LOTE OK 7", "")
                 .Espera("Validade DDMMAA")
                 .Digita("010100", "2", "1", "3")
                 .Espera("Confirma OP?")
@@ -159,6 +159,7 @@ Public Class Rotina708Tests
                 .Espera("* SALVO *")
             End With
             Assert.Contains("Operacao 708", oSessao.Saida)
+            Assert.Contains("<cpo cod=""1"" val=""LOTE OK 7"" const="""" />", oSessao.Saida)
             Assert.Equal(2, Text.RegularExpressions.Regex.Matches(oSessao.Saida, "<cpo cod=""2"" val=""12,5""").Count)
             Assert.Equal(3, oSessao.Op(55)("status"))
         End Using

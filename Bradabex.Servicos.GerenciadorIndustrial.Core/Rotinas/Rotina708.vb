@@ -589,6 +589,7 @@ Namespace Rotinas
                                 Me.Usuario.Alerta("MUITOS! ERRO CAD")
                                 Return False
                             End If
+                        Case Consts.TiposCamposPersonalizados.Texto
                         Case Else
                             Me.Usuario.Alerta("TIPO INVALIDO")
                             Return False
